@@ -16,7 +16,11 @@ Public Module Program
             If link Is Nothing Then
                 output.WriteLine("No link: " & line)
             Else
-                link.RaiseClick()
+                Try
+                    link.RaiseClick()
+                Catch exception As Exception When application.RaiseUnhandledException(exception)
+                End Try
+                Deployment.Current.Dispatcher.Run()
                 Show(application.RootVisual, output)
             End If
             line = input.ReadLine()

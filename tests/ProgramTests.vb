@@ -6,6 +6,17 @@ Public Class ProgramTests
         Return output.ToString()
     End Function
 
+    Private Shared Function Errors(ByVal action As Action) As String
+        Dim written As New StringWriter(), original = Console.Error
+        Console.SetError(written)
+        Try
+            action()
+        Finally
+            Console.SetError(original)
+        End Try
+        Return written.ToString()
+    End Function
+
     <Fact>
     Public Sub StartShowsBothLinksAndNoPage()
         Assert.Equal("[heike]" & Environment.NewLine & "[houjyouki]" & Environment.NewLine, Run(""))
@@ -21,5 +32,26 @@ Public Class ProgramTests
     <Fact>
     Public Sub HoujyoukiShowsTheSecondWork()
         Assert.Contains("方丈記" & Environment.NewLine & "鴨長明", Run("houjyouki"))
+    End Sub
+
+    <Fact>
+    Public Sub ErrorInAPageIsReportedToTheScriptAndTheProgramGoesOn()
+        Dim folder = Directory.CreateTempSubdirectory().FullName
+        File.WriteAllText(Path.Combine(folder, "Contents.xml"), "<a><情報><内容 title=""T"">X</内容></情報></a>")
+        Dim shown As String = Nothing
+        Dim script = Errors(Sub() shown = Run("houjyouki" & vbLf & "heike", folder))
+        Assert.StartsWith("throw new Error(""Unhandled Error in Silverlight Application ", script)
+        Assert.Contains(New NullReferenceException().Message, script)
+        Assert.EndsWith("T" & Environment.NewLine & "X" & Environment.NewLine, shown)
+    End Sub
+
+    <Fact>
+    Public Sub ReportEscapesTheMessageForTheScriptString()
+        Dim application As New App()
+        Dim script = Errors(Sub()
+                                application.RaiseUnhandledException(New Exception("a\b""c" & vbCrLf & "d" & vbLf & "e" & vbCr & "f"))
+                                Deployment.Current.Dispatcher.Run()
+                            End Sub)
+        Assert.Equal("throw new Error(""Unhandled Error in Silverlight Application a\\b'c\nd\ne\rf"");" & Environment.NewLine, script)
     End Sub
 End Class

@@ -18,5 +18,12 @@ Namespace System.Windows.Threading
         Public Sub BeginInvoke(ByVal method As [Delegate], ByVal ParamArray args() As Object)
             queue.Enqueue(Sub() method.DynamicInvoke(args))
         End Sub
+
+        ' Runs the queued calls, as the plug-in does between events.
+        Public Sub Run()
+            While queue.Count > 0
+                queue.Dequeue()()
+            End While
+        End Sub
     End Class
 End Namespace

@@ -19,6 +19,13 @@ Namespace System.Windows
             RaiseEvent [Exit](Me, EventArgs.Empty)
         End Sub
 
+        ' The runtime's part for an exception that escapes an event handler: answers whether the application handled it.
+        Public Function RaiseUnhandledException(ByVal exception As Exception) As Boolean
+            Dim e As New ApplicationUnhandledExceptionEventArgs With {.ExceptionObject = exception}
+            RaiseEvent UnhandledException(Me, e)
+            Return e.Handled
+        End Function
+
         ' Builds the tree of the XAML that uri names (/Assembly;component/File.xaml) onto component.
         Public Shared Sub LoadComponent(ByVal component As Object, ByVal uri As Uri)
             Dim parts = uri.OriginalString.TrimStart("/"c).Split(";component/")
