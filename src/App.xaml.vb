@@ -44,7 +44,7 @@ Partial Public Class App
             ' Backslashes are doubled first so the "\n" and "\r" escapes added afterwards are not
             ' doubled too. Double quotes become single quotes so they cannot close the script
             ' string. CRLF is replaced before lone LF so each pair becomes a single "\n".
-            errorMsg = errorMsg.Replace("\", "\\").Replace(""""c, "'"c).Replace(ChrW(13) & ChrW(10), "\n").Replace(ChrW(10), "\n").Replace(ChrW(13), "\r")
+            errorMsg = errorMsg.Replace("\", "\\").Replace(""""c, "'"c).Replace(vbCrLf, "\n").Replace(vbLf, "\n").Replace(vbCr, "\r")
 
             ' Throwing from script hands the message to the browser's script error display.
             System.Windows.Browser.HtmlPage.Window.Eval("throw new Error(""Unhandled Error in Silverlight Application " + errorMsg + """);")
