@@ -9,12 +9,10 @@ Public Class ContentsReader
     Public Function ReadTitle(ByVal Index As Integer) As String
         ' Index counts 情報 elements in document order; each needs a 内容 child carrying a title
         ' attribute.
-        Dim OneInfo As String = xmldoc.Descendants("情報").ElementAtOrDefault(Index).Element("内容").Attribute("title").Value
-        Return OneInfo
+        Return xmldoc.Descendants("情報").ElementAtOrDefault(Index).Element("内容").Attribute("title").Value
     End Function
 
     Public Function ReadNaiyou(ByVal Index As Integer) As String
-        Dim OneInfo As String = xmldoc.Descendants("情報").ElementAtOrDefault(Index).Element("内容").Value
-        Return OneInfo
+        Return xmldoc.Descendants("情報").ElementAtOrDefault(Index).Element("内容").Value
     End Function
 End Class
